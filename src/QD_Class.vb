@@ -791,3 +791,16 @@ End Class
 Class CANCOMM_TIMESTAMP
     Declare Auto Function QD_TimeStamp Lib "cancomm.dll" () As Double
 End Class
+
+Class CANCOMM
+    Declare Auto Function QD_InitBoard Lib "cancomm.dll" (ByRef hBoard As Short, ByVal p1 As Integer, ByVal p2 As Integer, ByVal p3 As Integer, ByVal p4 As Integer) As Integer
+    Declare Auto Function QD_InitInterface Lib "cancomm.dll" (ByVal hBoard As Short, ByVal p1 As Integer, ByVal p2 As Integer) As Integer
+    Declare Auto Function QD_AddNode Lib "cancomm.dll" (ByVal hBoard As Short, ByVal NodeID As Integer, ByVal p1 As Integer, ByVal p2 As Integer, ByVal p3 As Integer, ByVal p4 As Integer) As Integer
+    Declare Auto Function QD_SearchNode Lib "cancomm.dll" (ByVal hBoard As Short, ByVal NodeID As Integer) As Integer
+    Declare Auto Function QD_ReadSDO Lib "cancomm.dll" (ByVal hBoard As Short, ByVal NodeID As Integer, ByVal SdoNum As Byte, _
+        ByVal Index As UShort, ByVal SubIndex As UShort, ByRef Length As Integer, <[In](), Out()> ByVal Data() As Byte, <[In](), Out()> ByVal Abort() As Byte) As Integer
+    Declare Auto Function QD_WriteSDO Lib "cancomm.dll" (ByVal hBoard As Short, ByVal NodeID As Integer, ByVal SdoNum As Byte, _
+        ByVal Index As Integer, ByVal SubIndex As Integer, ByVal Length As Integer, ByVal Data() As Byte, <[In](), Out()> ByVal Abort() As Byte) As Integer
+    Declare Auto Function QD_SetOperational Lib "cancomm.dll" (ByVal hBoard As Short, ByVal NodeID As Integer) As Integer
+    Declare Auto Function QD_SetPreOperational Lib "cancomm.dll" (ByVal hBoard As Short, ByVal NodeID As Integer) As Integer
+End Class
