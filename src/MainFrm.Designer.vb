@@ -37,6 +37,7 @@ Partial Class Mainfrm
         Me.SetOperationalToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SetRemotelToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.lblStatus = New System.Windows.Forms.Label()
         Me.CapsuleSpeed = New System.Windows.Forms.Label()
         Me.HeadSpeed = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
@@ -159,6 +160,7 @@ Partial Class Mainfrm
         '
         Me.Panel1.BackgroundImage = CType(resources.GetObject("Panel1.BackgroundImage"), System.Drawing.Image)
         Me.Panel1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.Panel1.Controls.Add(Me.lblStatus)
         Me.Panel1.Controls.Add(Me.CapsuleSpeed)
         Me.Panel1.Controls.Add(Me.HeadSpeed)
         Me.Panel1.Controls.Add(Me.Label2)
@@ -186,6 +188,16 @@ Partial Class Mainfrm
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(682, 606)
         Me.Panel1.TabIndex = 2
+        '
+        'lblStatus
+        '
+        Me.lblStatus.AutoSize = True
+        Me.lblStatus.BackColor = System.Drawing.Color.Transparent
+        Me.lblStatus.ForeColor = System.Drawing.Color.Red
+        Me.lblStatus.Location = New System.Drawing.Point(400, 6)
+        Me.lblStatus.Name = "lblStatus"
+        Me.lblStatus.Size = New System.Drawing.Size(0, 13)
+        Me.lblStatus.TabIndex = 24
         '
         'CapsuleSpeed
         '
@@ -528,5 +540,6 @@ Partial Class Mainfrm
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents SetRemotelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
 
 End Class

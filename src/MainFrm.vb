@@ -138,6 +138,7 @@ Public Class Mainfrm
         Else
             StatusInfo.Add("HiVac Gauge Offline")
         End If
+        lblStatus.Text = String.Join(", ", StatusInfo.ToArray())
 
         ' Case valve
         SetValveImage("CRYO_CASE_VALVE", img_Case, New Object() {My.Resources.circ1_horz, My.Resources.circ1_vert})
