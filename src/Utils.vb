@@ -3,13 +3,14 @@ Imports System.Drawing.Printing
 
 Module Utils
     ''' <summary>
-    ''' Print a picture of the form as it stands on the screen on one page, scaled to fit inside the margins. With
-    ''' ShowPrintDialog the print dialog comes first and Cancel prints nothing; with Preview the page
-    ''' is shown in a preview instead of printed.
+    ''' Print a picture of the form as it stands on the screen on one page, scaled to fit inside the
+    ''' margins. With ShowPrintDialog the print dialog comes first and Cancel prints nothing; with
+    ''' Preview the page is shown in a preview instead of printed.
     ''' </summary>
     Public Sub PrintForm(ByVal TheForm As Form, ByVal ShowPrintDialog As Boolean, ByVal Preview As Boolean, ByVal Landscape As Boolean)
         Using Picture As New Bitmap(TheForm.Width, TheForm.Height), Doc As New PrintDocument
-            ' The picture is taken from the screen: Mono's DrawToBitmap leaves out the child controls.
+            ' The picture is taken from the screen, as Mono's DrawToBitmap leaves out the child
+            ' controls; the menu that was clicked closes first.
             Application.DoEvents()
             Using Screen As Graphics = Graphics.FromImage(Picture)
                 Screen.CopyFromScreen(TheForm.Location, Point.Empty, TheForm.Size)
