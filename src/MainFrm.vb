@@ -66,7 +66,7 @@ Public Class Mainfrm
 
         CanList.Add("SWITCH_HEATER_POWER", CRYO_NODE_ID, &H6032, 4, TCanType.F32, TCanAttr.RW)
         CanList.Add("CHAMBER_BLOCK_POWER", CRYO_NODE_ID, &H6022, 4, TCanType.F32, TCanAttr.RW)
-        CanList.Add("CHAMBER_NECK_POWER", CRYO_NODE_ID, &H6022, 4, TCanType.F32, TCanAttr.RW)
+        CanList.Add("CHAMBER_NECK_POWER", CRYO_NODE_ID, &H6012, 4, TCanType.F32, TCanAttr.RW)
 
         CanList.Add("COMPRESSOR_STATUS", COMPRESSOR_NODE_ID, &H6200, 2, TCanType.U8, TCanAttr.RO)
         CanList.Add("COMPRESSOR_CONTROL", COMPRESSOR_NODE_ID, &H6201, 1, TCanType.U8, TCanAttr.RW)

@@ -24,7 +24,7 @@ Public Class JobTests
     Public Sub ReadingsShowInTheirFormats()
         Dim F As Mainfrm = OpenMain()
         Assert.Equal({"4.75 V", "1.13 W", "2.3E-07", "4.05 K", "41.70 K", "3.92 K", "4.21 K", "4.19 K", "16.30 K", _
-                      "1.23E-003 W", "4.56E-002 W", "0.05 W", "1.20 Hz", "47.50 Hz"}, _
+                      "1.23E-003 W", "4.56E-002 W", "0.28 W", "1.20 Hz", "47.50 Hz"}, _
                      {F.CryopumpV.Text, F.CryopumpW.Text, F.ChamberPressure.Text, F.MagnetTemp.Text, F.lblStage1Temp.Text, _
                       F.lblStage2temp.Text, F.ChamberBlockTemp.Text, F.ChamberBackUpTemp.Text, F.SwitchTemp.Text, _
                       F.SwitchPower.Text, F.ChamberBlockPower.Text, F.ChamberNeckPower.Text, F.HeadSpeed.Text, F.CapsuleSpeed.Text})
