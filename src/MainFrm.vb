@@ -216,7 +216,7 @@ Public Class Mainfrm
     End Sub
 
     Private Sub AllowControlToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllowControlToolStripMenuItem.Click
-        Me.TopMost = AllowControlToolStripMenuItem.Checked
+        Me.TopMost = AlwayOnTopToolStripMenuItem.Checked
         If PasswordGiven Then
             ' Already entered -- toggle control state
             SetPointsAllowed = Not SetPointsAllowed
