@@ -276,10 +276,10 @@ Public Class QdCan
     Private Sub Wait(ByVal TimeSec As Double)
         ' Sleep blocks the calling thread, so on the UI thread the form does not repaint during
         ' the wait.
-        Call Sleep(CLng(TimeSec * 1000))
+        Call Sleep(CInt(TimeSec * 1000))
     End Sub
 
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Long)
+    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Write value to node.
