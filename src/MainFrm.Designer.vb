@@ -31,7 +31,7 @@ Partial Class Mainfrm
         Me.ControlsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AllowControlToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AlwayOnTopToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SdsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AdvancedToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RunForeverToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SetHeartbeatToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SetOperationalToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -107,7 +107,7 @@ Partial Class Mainfrm
         '
         'ControlsToolStripMenuItem
         '
-        Me.ControlsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AllowControlToolStripMenuItem, Me.AlwayOnTopToolStripMenuItem, Me.SdsToolStripMenuItem})
+        Me.ControlsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AllowControlToolStripMenuItem, Me.AlwayOnTopToolStripMenuItem, Me.AdvancedToolStripMenuItem})
         Me.ControlsToolStripMenuItem.Name = "ControlsToolStripMenuItem"
         Me.ControlsToolStripMenuItem.Size = New System.Drawing.Size(59, 20)
         Me.ControlsToolStripMenuItem.Text = "Controls"
@@ -125,12 +125,12 @@ Partial Class Mainfrm
         Me.AlwayOnTopToolStripMenuItem.Size = New System.Drawing.Size(142, 22)
         Me.AlwayOnTopToolStripMenuItem.Text = "Alway On Top"
         '
-        'SdsToolStripMenuItem
+        'AdvancedToolStripMenuItem
         '
-        Me.SdsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RunForeverToolStripMenuItem, Me.SetHeartbeatToolStripMenuItem, Me.SetOperationalToolStripMenuItem, Me.SetRemotelToolStripMenuItem})
-        Me.SdsToolStripMenuItem.Name = "SdsToolStripMenuItem"
-        Me.SdsToolStripMenuItem.Size = New System.Drawing.Size(142, 22)
-        Me.SdsToolStripMenuItem.Text = "Advanced"
+        Me.AdvancedToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RunForeverToolStripMenuItem, Me.SetHeartbeatToolStripMenuItem, Me.SetOperationalToolStripMenuItem, Me.SetRemotelToolStripMenuItem})
+        Me.AdvancedToolStripMenuItem.Name = "AdvancedToolStripMenuItem"
+        Me.AdvancedToolStripMenuItem.Size = New System.Drawing.Size(142, 22)
+        Me.AdvancedToolStripMenuItem.Text = "Advanced"
         '
         'RunForeverToolStripMenuItem
         '
@@ -506,7 +506,7 @@ Partial Class Mainfrm
     Friend WithEvents ControlsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AllowControlToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AlwayOnTopToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SdsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AdvancedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RunForeverToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SetHeartbeatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SetOperationalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -180,7 +180,7 @@ Public Class Mainfrm
     Private Sub RefreshSetControlAccess()
         CryopumpControlActivate.Visible = Me.SetPointsAllowed
         Me.RunForeverToolStripMenuItem.Enabled = Me.SetPointsAllowed
-        SdsToolStripMenuItem.Enabled = Me.SetPointsAllowed
+        AdvancedToolStripMenuItem.Enabled = Me.SetPointsAllowed
         SetRemotelToolStripMenuItem.Enabled = Me.SetPointsAllowed
 
 
