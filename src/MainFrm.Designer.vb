@@ -35,7 +35,7 @@ Partial Class Mainfrm
         Me.RunForeverToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SetHeartbeatToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SetOperationalToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SetRemotelToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RemoteEnableToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.lblStatus = New System.Windows.Forms.Label()
         Me.CapsuleSpeed = New System.Windows.Forms.Label()
@@ -127,7 +127,7 @@ Partial Class Mainfrm
         '
         'AdvancedToolStripMenuItem
         '
-        Me.AdvancedToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RunForeverToolStripMenuItem, Me.SetHeartbeatToolStripMenuItem, Me.SetOperationalToolStripMenuItem, Me.SetRemotelToolStripMenuItem})
+        Me.AdvancedToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RunForeverToolStripMenuItem, Me.SetHeartbeatToolStripMenuItem, Me.SetOperationalToolStripMenuItem, Me.RemoteEnableToolStripMenuItem})
         Me.AdvancedToolStripMenuItem.Name = "AdvancedToolStripMenuItem"
         Me.AdvancedToolStripMenuItem.Size = New System.Drawing.Size(142, 22)
         Me.AdvancedToolStripMenuItem.Text = "Advanced"
@@ -150,11 +150,11 @@ Partial Class Mainfrm
         Me.SetOperationalToolStripMenuItem.Size = New System.Drawing.Size(263, 22)
         Me.SetOperationalToolStripMenuItem.Text = "Cryostat Controller - Set Operational"
         '
-        'SetRemotelToolStripMenuItem
+        'RemoteEnableToolStripMenuItem
         '
-        Me.SetRemotelToolStripMenuItem.Name = "SetRemotelToolStripMenuItem"
-        Me.SetRemotelToolStripMenuItem.Size = New System.Drawing.Size(263, 22)
-        Me.SetRemotelToolStripMenuItem.Text = "Compressor Controller - Remote Enable"
+        Me.RemoteEnableToolStripMenuItem.Name = "RemoteEnableToolStripMenuItem"
+        Me.RemoteEnableToolStripMenuItem.Size = New System.Drawing.Size(263, 22)
+        Me.RemoteEnableToolStripMenuItem.Text = "Compressor Controller - Remote Enable"
         '
         'Panel1
         '
@@ -538,7 +538,7 @@ Partial Class Mainfrm
     Friend WithEvents CapsuleSpeed As System.Windows.Forms.Label
     Friend WithEvents HeadSpeed As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents SetRemotelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoteEnableToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents lblStatus As System.Windows.Forms.Label
 

@@ -181,7 +181,7 @@ Public Class Mainfrm
         CryopumpControlActivate.Visible = Me.SetPointsAllowed
         Me.RunForeverToolStripMenuItem.Enabled = Me.SetPointsAllowed
         AdvancedToolStripMenuItem.Enabled = Me.SetPointsAllowed
-        SetRemotelToolStripMenuItem.Enabled = Me.SetPointsAllowed
+        RemoteEnableToolStripMenuItem.Enabled = Me.SetPointsAllowed
 
 
     End Sub
@@ -195,7 +195,7 @@ Public Class Mainfrm
         End Try
     End Sub
 
-    Private Sub SetRemotelToolStripMenuIte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetRemotelToolStripMenuItem.Click
+    Private Sub RemoteEnableToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoteEnableToolStripMenuItem.Click
         Try
             CanList.NamedItem("COMPRESSOR_REMOTE_ENABLE").CanValue = 1
         Catch ex As CANException

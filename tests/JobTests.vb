@@ -211,7 +211,7 @@ Public Class JobTests
     <Fact>
     Public Sub RemoteEnableWritesOne()
         Dim F As Mainfrm = OpenAllowed()
-        F.SetRemotelToolStripMenuItem.PerformClick()
+        F.RemoteEnableToolStripMenuItem.PerformClick()
         Assert.Equal(1, Held(F, "COMPRESSOR_REMOTE_ENABLE"))
     End Sub
 
