@@ -23,7 +23,7 @@ Partial Class CryopumpControlfrm
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.txtCryopumpVoltage = New System.Windows.Forms.TextBox()
+        Me.txtCryopumpPower = New System.Windows.Forms.TextBox()
         Me.btnSet = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -36,12 +36,12 @@ Partial Class CryopumpControlfrm
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "Heater Power (W)"
         '
-        'txtCryopumpVoltage
+        'txtCryopumpPower
         '
-        Me.txtCryopumpVoltage.Location = New System.Drawing.Point(110, 12)
-        Me.txtCryopumpVoltage.Name = "txtCryopumpVoltage"
-        Me.txtCryopumpVoltage.Size = New System.Drawing.Size(60, 20)
-        Me.txtCryopumpVoltage.TabIndex = 1
+        Me.txtCryopumpPower.Location = New System.Drawing.Point(110, 12)
+        Me.txtCryopumpPower.Name = "txtCryopumpPower"
+        Me.txtCryopumpPower.Size = New System.Drawing.Size(60, 20)
+        Me.txtCryopumpPower.TabIndex = 1
         '
         'btnSet
         '
@@ -59,7 +59,7 @@ Partial Class CryopumpControlfrm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(238, 45)
         Me.Controls.Add(Me.btnSet)
-        Me.Controls.Add(Me.txtCryopumpVoltage)
+        Me.Controls.Add(Me.txtCryopumpPower)
         Me.Controls.Add(Me.Label1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "CryopumpControlfrm"
@@ -69,6 +69,6 @@ Partial Class CryopumpControlfrm
 
     End Sub
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents txtCryopumpVoltage As System.Windows.Forms.TextBox
+    Friend WithEvents txtCryopumpPower As System.Windows.Forms.TextBox
     Friend WithEvents btnSet As System.Windows.Forms.Button
 End Class

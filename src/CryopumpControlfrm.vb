@@ -2,7 +2,7 @@ Public Class CryopumpControlfrm
 
     Private Sub btnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
         Dim Power As Single
-        If Not Single.TryParse(txtCryopumpVoltage.Text, Power) Then
+        If Not Single.TryParse(txtCryopumpPower.Text, Power) Then
             MsgBox("Heater power must be a number.", MsgBoxStyle.OkOnly, "CryoMon")
             Exit Sub
         End If

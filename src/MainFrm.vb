@@ -441,9 +441,9 @@ Public Class Mainfrm
         Try
             ' On a read failure the field is cleared so the form opens empty rather than with a
             ' stale value.
-            My.Forms.CryopumpControlfrm.txtCryopumpVoltage.Text = CStr(CanList.NamedItem("CRYOPUMP_HEATER_POWER").CanValue)
+            My.Forms.CryopumpControlfrm.txtCryopumpPower.Text = CStr(CanList.NamedItem("CRYOPUMP_HEATER_POWER").CanValue)
         Catch ex As CANException
-            My.Forms.CryopumpControlfrm.txtCryopumpVoltage.Text = ""
+            My.Forms.CryopumpControlfrm.txtCryopumpPower.Text = ""
         End Try
         ShowFormAtCursor(My.Forms.CryopumpControlfrm)
     End Sub

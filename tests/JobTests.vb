@@ -166,11 +166,11 @@ Public Class JobTests
         Dim Pump As CryopumpControlfrm = MyProject.Forms.CryopumpControlfrm
         Assert.True(Pump.Visible)
         Assert.Equal(New Drawing.Point(Control.MousePosition.X + 10, Control.MousePosition.Y + 10), Pump.Location)
-        Assert.Equal(1.13F, CSng(Pump.txtCryopumpVoltage.Text))
-        Pump.txtCryopumpVoltage.Text = "warm"
+        Assert.Equal(1.13F, CSng(Pump.txtCryopumpPower.Text))
+        Pump.txtCryopumpPower.Text = "warm"
         Assert.Equal("Heater power must be a number.", Answer(AddressOf Pump.btnSet.PerformClick, "OK"))
         Assert.Equal(1.13F, Held(F, "CRYOPUMP_HEATER_POWER"))
-        Pump.txtCryopumpVoltage.Text = "2.5"
+        Pump.txtCryopumpPower.Text = "2.5"
         Pump.btnSet.PerformClick()
         Assert.Equal(2.5F, Held(F, "CRYOPUMP_HEATER_POWER"))
         Assert.True(Pump.IsDisposed)
