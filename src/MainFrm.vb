@@ -500,7 +500,7 @@ Public Class Mainfrm
         Try
             ' Put cryostat controller into operational state.  Will also start transmitting heartbeats, causing all
             '   other cryostat nodes (actuator!) to be put into their operational state.
-            QdCan.Instance().SetOperational(2L)
+            QdCan.Instance().SetOperational(CRYO_NODE_ID)
         Catch ex As CANException
             MsgBox("Failed to set Cryostat Controller operational. Check to make sure it is online.", MsgBoxStyle.OkOnly, "CryoMon Error")
         End Try
