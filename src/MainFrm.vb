@@ -42,14 +42,14 @@ Public Class Mainfrm
 
         ' Add SDOs to list
         CanList.Clear()
-        ' 25104 is &H6210, so the vent, flush and case valves are subindices 2 to 4 of the same
-        ' object as the HiVac valve entries.
-        CanList.Add("CRYO_HE_VENT_VALVE", CRYO_NODE_ID, 25104, 2, TCanType.U8, TCanAttr.RW)
-        CanList.Add("CRYO_FLUSH_VALVE", CRYO_NODE_ID, 25104, 3, TCanType.U8, TCanAttr.RW)
-        CanList.Add("CRYO_CASE_VALVE", CRYO_NODE_ID, 25104, 4, TCanType.U8, TCanAttr.RW)
-        CanList.Add("HEARTBEAT_TIMEOUT_SET", CRYO_NODE_ID, 24577, 2, TCanType.S32, TCanAttr.RW)
-        CanList.Add("CIRC_PUMP_SWITCH", CRYO_NODE_ID, 25106, 1, TCanType.U8, TCanAttr.RW)
-        CanList.Add("HIVAC_PRESSURE", HIVACGAUGE_NODE_ID, 24576, 1, TCanType.F32, TCanAttr.RO)
+        ' The vent, flush and case valves are subindices 2 to 4 of &H6210, the same object as the
+        ' HiVac valve entries.
+        CanList.Add("CRYO_HE_VENT_VALVE", CRYO_NODE_ID, &H6210, 2, TCanType.U8, TCanAttr.RW)
+        CanList.Add("CRYO_FLUSH_VALVE", CRYO_NODE_ID, &H6210, 3, TCanType.U8, TCanAttr.RW)
+        CanList.Add("CRYO_CASE_VALVE", CRYO_NODE_ID, &H6210, 4, TCanType.U8, TCanAttr.RW)
+        CanList.Add("HEARTBEAT_TIMEOUT_SET", CRYO_NODE_ID, &H6001, 2, TCanType.S32, TCanAttr.RW)
+        CanList.Add("CIRC_PUMP_SWITCH", CRYO_NODE_ID, &H6212, 1, TCanType.U8, TCanAttr.RW)
+        CanList.Add("HIVAC_PRESSURE", HIVACGAUGE_NODE_ID, &H6000, 1, TCanType.F32, TCanAttr.RO)
         CanList.Add("HIVACGAUGE_NODE_STATE", HIVACGAUGE_NODE_ID, &H2001, 6, TCanType.U8, TCanAttr.RO)
         ' Status and open/close address the same object, &H6210 sub 5; the two names separate the
         ' read use from the write use.
