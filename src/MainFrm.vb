@@ -238,8 +238,6 @@ Public Class Mainfrm
 #Region " CAn Background Worker "
     Private Sub CANBackgroundWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles CANBackgroundWorker.DoWork
 
-        Dim MyCan As QdCan = QdCan.Instance()
-
         Do
             ' Loop thru the nodes
             For Each TheNode As CANNod In NodeList

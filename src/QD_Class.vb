@@ -425,7 +425,6 @@ Public Class QdCan
 
         If valueSize > 0 Then
 
-            Dim pData As Object = New VariantWrapper(dataWrite)
             '
             ' buffer written value - can change over different
             ' iterations over the network
