@@ -716,8 +716,8 @@ Public Class QdCan
     ''' <remarks></remarks>
     Private Function SizeOfByteArray(ByVal value As Byte()) As UInt32
         ' This works for any lower bound, and an empty array gives 0.
-        Return UBound(CType(value, Byte()), 1) _
-             - LBound(CType(value, Byte()), 1) + 1
+        Return UBound(value, 1) _
+             - LBound(value, 1) + 1
     End Function
 
     ''' <summary>
